@@ -190,7 +190,7 @@ Public Class Form1
                 FileClose(1)
 
                 'Create the csv_file_name
-                csv_file_name = Mid(i, InStrRev(i, "\") + 1, 8) & "-" & upmu_complete_output(0).data.timestamp.year & Format(upmu_complete_output(0).data.timestamp.month, "D2") & Format(upmu_complete_output(0).data.timestamp.day, "D2") & Format(upmu_complete_output(0).data.timestamp.hour, "D2") & Format(upmu_complete_output(0).data.timestamp.min, "D2") & Format(upmu_complete_output(0).data.timestamp.sec, "D2") & "-" & txtUPMULocation.Text & ".csv"
+                csv_file_name = Mid(i, InStrRev(i, IO.Path.DirectorySeparatorChar) + 1, 8) & "-" & upmu_complete_output(0).data.timestamp.year & Format(upmu_complete_output(0).data.timestamp.month, "D2") & Format(upmu_complete_output(0).data.timestamp.day, "D2") & Format(upmu_complete_output(0).data.timestamp.hour, "D2") & Format(upmu_complete_output(0).data.timestamp.min, "D2") & Format(upmu_complete_output(0).data.timestamp.sec, "D2") & "-" & txtUPMULocation.Text & ".csv"
                 ' Latitude and longitude come from the first second only.
                 csv_file_missing_data = "µPMU location," & txtUPMULocation.Text & "," & vbCrLf & "µPMU latitude," & upmu_complete_output(0).debug_info_gps.Lat & "," & vbCrLf & "µPMU longitude," & upmu_complete_output(0).debug_info_gps.Lon & "," & vbCrLf
                 ' The column order here must match the concatenation order of each data row. Every
