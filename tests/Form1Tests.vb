@@ -1,9 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports System.Windows.Forms
-Imports Binary_dat_to_csv_file_converter
-Imports Xunit
-
 ' The tests share one X display and one UI thread, so they run one after another in this class.
 Public Class Form1Tests
     Implements IDisposable
