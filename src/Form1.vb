@@ -132,6 +132,9 @@ Public Class Form1
     End Sub
 
     Private Sub btnConvert_dat_files_to_csv_files_Click(sender As Object, e As EventArgs) Handles btnConvert_dat_files_to_csv_files.Click
+        ' The Stop button is enabled only while a run goes on. DoEvents lets a second click in,
+        ' and its run would reuse the shared records and file numbers.
+        If btnCancelFileConversion.Enabled Then Exit Sub
         Dim dat_files = My.Computer.FileSystem.GetFiles(txtDatFolder.Text, FileIO.SearchOption.SearchTopLevelOnly, "*.dat")
         Dim csv_file_name As String = ""
         Dim csv_file_missing_data As String = ""
@@ -312,6 +315,9 @@ Public Class Form1
     End Sub
 
     Private Sub btnAddParametersToDatFiles_Click(sender As Object, e As EventArgs) Handles btnAddParametersToDatFiles.Click
+        ' The Stop button is enabled only while a run goes on. DoEvents lets a second click in,
+        ' and its run would reuse the shared records and file numbers.
+        If btnCancelFileConversion.Enabled Then Exit Sub
         Dim dat_files = My.Computer.FileSystem.GetFiles(txtDatFolder.Text, FileIO.SearchOption.SearchTopLevelOnly, "*.dat")
         Dim csv_file_name As String = ""
         Dim csv_file_missing_data As String = ""
@@ -356,7 +362,11 @@ Public Class Form1
                 Next
                 FileClose(1)
 
-                FileOpen(2, "C:\Users\selvelia\Downloads\recreated file\recreated file.dat", OpenMode.Binary)
+                ' Each file is written under its own name to the output folder. Binary mode does
+                ' not truncate, so an older file of that name is deleted first.
+                Dim recreated_file_name = txtOutputFolder.Text & "\" & IO.Path.GetFileName(i)
+                IO.File.Delete(recreated_file_name)
+                FileOpen(2, recreated_file_name, OpenMode.Binary)
                 'writes to the hard disk
                 For sec = 0 To (binaryFileRecordingPeriodInSeconds - 1)
                     ' Fields are written in the same order as they are read, so the output keeps

@@ -201,6 +201,24 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub AddParameters_WritesEachDatFileToTheOutputFolder()
+        WriteDat("PMU00001.dat", 60, 10, False)
+        WriteDat("PMU00002.dat", 60, 10, False)
+        Dim outputFolder = Directory.CreateDirectory(Path.Combine(datFolder, "out")).FullName
+        Open()
+        form.chkWriteCSVFilesToSameFolder.Checked = False
+        form.txtOutputFolder.Text = outputFolder
+        ' The window hides this button, so the test shows it to click it.
+        form.btnAddParametersToDatFiles.Visible = True
+
+        Assert.Equal({"Successfully created new files."}, CloseModalWindows(Sub() form.btnAddParametersToDatFiles.PerformClick()))
+
+        For Each name In {"PMU00001.dat", "PMU00002.dat"}
+            Assert.Equal(File.ReadAllBytes(Path.Combine(datFolder, name)), File.ReadAllBytes(Path.Combine(outputFolder, name)))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Stop_FinishesThePresentFileAndConvertsNoOther()
         WriteDat("PMU00001.dat", 60, 10, True)
         WriteDat("PMU00002.dat", 60, 10, True)
