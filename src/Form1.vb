@@ -43,7 +43,7 @@ Public Class Form1
     ''' <summary>
     ''' These are four Integers, 16 bytes per second.
     ''' </summary>
-    Private Structure umpu_debug_info_pll
+    Private Structure upmu_debug_info_pll
         Dim Ppl_State As Integer
         Dim Pps_Prd As Integer
         Dim Curr_Err As Integer
@@ -53,7 +53,7 @@ Public Class Form1
     ''' <summary>
     ''' These are seven Singles, 28 bytes per second.
     ''' </summary>
-    Private Structure umpu_debug_info_gps
+    Private Structure upmu_debug_info_gps
         Dim Alt As Single
         Dim Lat As Single
         Dim Hdop As Single
@@ -82,8 +82,8 @@ Public Class Form1
     ''' </summary>
     Private Structure upmu_one_second_output
         Dim data As upmu_one_second_set
-        Dim debug_info_pll As umpu_debug_info_pll
-        Dim debug_info_gps As umpu_debug_info_gps
+        Dim debug_info_pll As upmu_debug_info_pll
+        Dim debug_info_gps As upmu_debug_info_gps
         Dim expansion_set_one As upmu_one_second_expansion_set_one
     End Structure
 
