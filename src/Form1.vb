@@ -137,7 +137,7 @@ Public Class Form1
         If btnCancelFileConversion.Enabled Then Exit Sub
         Dim dat_files = My.Computer.FileSystem.GetFiles(txtDatFolder.Text, FileIO.SearchOption.SearchTopLevelOnly, "*.dat")
         Dim csv_file_name As String = ""
-        Dim csv_file_missing_data As String = ""
+        Dim csv_file_header As String = ""
 
         'Ensure a decimal is a period
         System.Threading.Thread.CurrentThread.CurrentCulture = System.Globalization.CultureInfo.CreateSpecificCulture("en-US")
@@ -195,14 +195,14 @@ Public Class Form1
                 'Create the csv_file_name
                 csv_file_name = Mid(i, InStrRev(i, IO.Path.DirectorySeparatorChar) + 1, 8) & "-" & upmu_complete_output(0).data.timestamp.year & Format(upmu_complete_output(0).data.timestamp.month, "D2") & Format(upmu_complete_output(0).data.timestamp.day, "D2") & Format(upmu_complete_output(0).data.timestamp.hour, "D2") & Format(upmu_complete_output(0).data.timestamp.min, "D2") & Format(upmu_complete_output(0).data.timestamp.sec, "D2") & "-" & txtUPMULocation.Text & ".csv"
                 ' Latitude and longitude come from the first second only.
-                csv_file_missing_data = "µPMU location," & txtUPMULocation.Text & "," & vbCrLf & "µPMU latitude," & upmu_complete_output(0).debug_info_gps.Lat & "," & vbCrLf & "µPMU longitude," & upmu_complete_output(0).debug_info_gps.Lon & "," & vbCrLf
+                csv_file_header = "µPMU location," & txtUPMULocation.Text & "," & vbCrLf & "µPMU latitude," & upmu_complete_output(0).debug_info_gps.Lat & "," & vbCrLf & "µPMU longitude," & upmu_complete_output(0).debug_info_gps.Lon & "," & vbCrLf
                 ' The column order here must match the concatenation order of each data row. Every
                 ' field, including the last, ends with a separator.
-                csv_file_missing_data = csv_file_missing_data & "sample interval (msec),date stamp,time stamp,status,L1-E voltage RMS fundamental magnitude,L1-E voltage fundamental angle,L2-E voltage RMS fundamental magnitude,L2-E voltage fundamental angle,L3-E voltage RMS fundamental magnitude,L3-E voltage fundamental angle,L1 current RMS fundamental magnitude,L1 current fundamental angle,L2 current RMS fundamental magnitude,L2 current fundamental angle,L3 current RMS fundamental magnitude,L3 current fundamental angle,center frequency offset,disciplined vs GPS pps difference,ppl state,pps prd,gps alt,gps hasfix,gps hdop,gps lat,gps lon,gps satellites,gps state,"
+                csv_file_header = csv_file_header & "sample interval (msec),date stamp,time stamp,status,L1-E voltage RMS fundamental magnitude,L1-E voltage fundamental angle,L2-E voltage RMS fundamental magnitude,L2-E voltage fundamental angle,L3-E voltage RMS fundamental magnitude,L3-E voltage fundamental angle,L1 current RMS fundamental magnitude,L1 current fundamental angle,L2 current RMS fundamental magnitude,L2 current fundamental angle,L3 current RMS fundamental magnitude,L3 current fundamental angle,center frequency offset,disciplined vs GPS pps difference,ppl state,pps prd,gps alt,gps hasfix,gps hdop,gps lat,gps lon,gps satellites,gps state,"
                 If chkDatFilesContainAdditionalParameters.Checked = True Then
-                    csv_file_missing_data = csv_file_missing_data & "fundamental W total,fundamental VAR total,fundamental VA total,fundamental dPF total,frequency one second L1-E,frequency C37 L1-E,"
+                    csv_file_header = csv_file_header & "fundamental W total,fundamental VAR total,fundamental VA total,fundamental dPF total,frequency one second L1-E,frequency C37 L1-E,"
                 End If
-                csv_file_missing_data = csv_file_missing_data & vbCrLf
+                csv_file_header = csv_file_header & vbCrLf
                 'Calculate the number of samples per second in the PMU .dat files to set the time between samples
                 numSamplesPerSecond = 1000 / upmu_complete_output(0).data.sample_interval_in_milliseconds
                 Dim timeIncrement = 1 / numSamplesPerSecond
@@ -271,27 +271,27 @@ Public Class Form1
                     ' With "." as separator, commas and periods are swapped through a "#"
                     ' placeholder, so "12.5,3" becomes "12.5#3", then "12,5#3", then "12,5.3". Any
                     ' "#" already in the location text also ends up as a period.
-                    csv_file_missing_data = csv_file_missing_data.Replace(",", "#")
+                    csv_file_header = csv_file_header.Replace(",", "#")
                     csv_file_data_new_string = csv_file_data_new_string.Replace(",", "#")
-                    csv_file_missing_data = csv_file_missing_data.Replace(".", ",")
+                    csv_file_header = csv_file_header.Replace(".", ",")
                     csv_file_data_new_string = csv_file_data_new_string.Replace(".", ",")
-                    csv_file_missing_data = csv_file_missing_data.Replace("#", ".")
+                    csv_file_header = csv_file_header.Replace("#", ".")
                     csv_file_data_new_string = csv_file_data_new_string.Replace("#", ".")
                 Else
                     ' Any string works as separator, and an empty one deletes the commas so fields
                     ' run together. Commas typed into the location text also become separators.
-                    csv_file_missing_data = csv_file_missing_data.Replace(",", txtCSVFileDelimiter.Text)
+                    csv_file_header = csv_file_header.Replace(",", txtCSVFileDelimiter.Text)
                     csv_file_data_new_string = csv_file_data_new_string.Replace(",", txtCSVFileDelimiter.Text)
 
                     ' The separator replacement must run first. Reversed, the decimal commas
                     ' created here would also be turned into the separator.
                     If ComboBoxCSVFileDecimalMark.Text = "Comma" Then
-                        csv_file_missing_data = csv_file_missing_data.Replace(".", ",")
+                        csv_file_header = csv_file_header.Replace(".", ",")
                         csv_file_data_new_string = csv_file_data_new_string.Replace(".", ",")
                     End If
                 End If
 
-                My.Computer.FileSystem.WriteAllText(txtOutputFolder.Text & "\" & csv_file_name, csv_file_missing_data & csv_file_data_new_string, False)
+                My.Computer.FileSystem.WriteAllText(txtOutputFolder.Text & "\" & csv_file_name, csv_file_header & csv_file_data_new_string, False)
                 ' The count lives only in the text box and is parsed back each time.
                 txtNumberOfFilesConverted.Text = CInt(txtNumberOfFilesConverted.Text) + 1
                 My.Application.DoEvents()
@@ -320,7 +320,7 @@ Public Class Form1
         If btnCancelFileConversion.Enabled Then Exit Sub
         Dim dat_files = My.Computer.FileSystem.GetFiles(txtDatFolder.Text, FileIO.SearchOption.SearchTopLevelOnly, "*.dat")
         Dim csv_file_name As String = ""
-        Dim csv_file_missing_data As String = ""
+        Dim csv_file_header As String = ""
 
         If chkWriteCSVFilesToSameFolder.Checked Then txtOutputFolder.Text = txtDatFolder.Text
 
