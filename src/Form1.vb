@@ -211,7 +211,7 @@ Public Class Form1
                 ' second needs 108000 entries.
                 Dim csv_file_data(numSamplesPerSecond * binaryFileRecordingPeriodInSeconds - 1) As String
                 Dim timestamp As Double
-                Dim samplesFolderOneSecond As Integer
+                Dim csvRowIndex As Integer
                 For sec = 0 To (binaryFileRecordingPeriodInSeconds - 1)
                     ' With at least 60 seconds per file, the last second shows 100%.
                     txtPercentPresentFileConverted.Text = CInt(sec / (binaryFileRecordingPeriodInSeconds - 1) * 100) & "%"
@@ -219,34 +219,34 @@ Public Class Form1
                     ' the loop runs on the UI thread.
                     My.Application.DoEvents()
                     ' Only the whole second comes from the file, and each sample adds
-                    ' samplesPerSec / numSamplesPerSecond. At 120 per second, sample 30 of second
+                    ' sample / numSamplesPerSecond. At 120 per second, sample 30 of second
                     ' 12 prints "12.2500000".
                     timestamp = upmu_complete_output(sec).data.timestamp.sec
-                    For samplesPerSec = 0 To (numSamplesPerSecond - 1)
-                        samplesFolderOneSecond = sec * numSamplesPerSecond + samplesPerSec
+                    For sample = 0 To (numSamplesPerSecond - 1)
+                        csvRowIndex = sec * numSamplesPerSecond + sample
                         ' Status and the vectors are per sample, while PLL and GPS values are per
                         ' second and repeat on every row of that second.
-                        csv_file_data(samplesFolderOneSecond) =
+                        csv_file_data(csvRowIndex) =
                             upmu_complete_output(sec).data.sample_interval_in_milliseconds & "," &
                             upmu_complete_output(sec).data.timestamp.year & "/" &
                             upmu_complete_output(sec).data.timestamp.month & "/" &
                             upmu_complete_output(sec).data.timestamp.day & "," &
                             upmu_complete_output(sec).data.timestamp.hour & ":" &
                             upmu_complete_output(sec).data.timestamp.min & ":" &
-                            Format(Math.Round((timestamp + (samplesPerSec * timeIncrement)), 7), "F7") & "," &
-                            upmu_complete_output(sec).data.status(samplesPerSec) & "," &
-                            upmu_complete_output(sec).data.l1_e_vector_space(samplesPerSec).fundamental_magnitude_volts & "," &
-                            upmu_complete_output(sec).data.l1_e_vector_space(samplesPerSec).phase_in_degrees & "," &
-                            upmu_complete_output(sec).data.l2_e_vector_space(samplesPerSec).fundamental_magnitude_volts & "," &
-                            upmu_complete_output(sec).data.l2_e_vector_space(samplesPerSec).phase_in_degrees & "," &
-                            upmu_complete_output(sec).data.l3_e_vector_space(samplesPerSec).fundamental_magnitude_volts & "," &
-                            upmu_complete_output(sec).data.l3_e_vector_space(samplesPerSec).phase_in_degrees & "," &
-                            upmu_complete_output(sec).data.c1_e_vector_space(samplesPerSec).fundamental_magnitude_volts & "," &
-                            upmu_complete_output(sec).data.c1_e_vector_space(samplesPerSec).phase_in_degrees & "," &
-                            upmu_complete_output(sec).data.c2_e_vector_space(samplesPerSec).fundamental_magnitude_volts & "," &
-                            upmu_complete_output(sec).data.c2_e_vector_space(samplesPerSec).phase_in_degrees & "," &
-                            upmu_complete_output(sec).data.c3_e_vector_space(samplesPerSec).fundamental_magnitude_volts & "," &
-                            upmu_complete_output(sec).data.c3_e_vector_space(samplesPerSec).phase_in_degrees & "," &
+                            Format(Math.Round((timestamp + (sample * timeIncrement)), 7), "F7") & "," &
+                            upmu_complete_output(sec).data.status(sample) & "," &
+                            upmu_complete_output(sec).data.l1_e_vector_space(sample).fundamental_magnitude_volts & "," &
+                            upmu_complete_output(sec).data.l1_e_vector_space(sample).phase_in_degrees & "," &
+                            upmu_complete_output(sec).data.l2_e_vector_space(sample).fundamental_magnitude_volts & "," &
+                            upmu_complete_output(sec).data.l2_e_vector_space(sample).phase_in_degrees & "," &
+                            upmu_complete_output(sec).data.l3_e_vector_space(sample).fundamental_magnitude_volts & "," &
+                            upmu_complete_output(sec).data.l3_e_vector_space(sample).phase_in_degrees & "," &
+                            upmu_complete_output(sec).data.c1_e_vector_space(sample).fundamental_magnitude_volts & "," &
+                            upmu_complete_output(sec).data.c1_e_vector_space(sample).phase_in_degrees & "," &
+                            upmu_complete_output(sec).data.c2_e_vector_space(sample).fundamental_magnitude_volts & "," &
+                            upmu_complete_output(sec).data.c2_e_vector_space(sample).phase_in_degrees & "," &
+                            upmu_complete_output(sec).data.c3_e_vector_space(sample).fundamental_magnitude_volts & "," &
+                            upmu_complete_output(sec).data.c3_e_vector_space(sample).phase_in_degrees & "," &
                             upmu_complete_output(sec).debug_info_pll.Center_Frq_Offset & "," &
                             upmu_complete_output(sec).debug_info_pll.Curr_Err & "," &
                             upmu_complete_output(sec).debug_info_pll.Ppl_State & "," &
@@ -259,9 +259,9 @@ Public Class Form1
                             upmu_complete_output(sec).debug_info_gps.Satellites & "," &
                             upmu_complete_output(sec).debug_info_gps.State & ","
                         If chkDatFilesContainAdditionalParameters.Checked Then
-                            csv_file_data(samplesFolderOneSecond) = csv_file_data(samplesFolderOneSecond) & upmu_complete_output(sec).expansion_set_one.fundamental_watts_total(samplesPerSec) & "," & upmu_complete_output(sec).expansion_set_one.fundamental_var_total(samplesPerSec) & "," & upmu_complete_output(sec).expansion_set_one.fundamental_va_total(samplesPerSec) & "," & upmu_complete_output(sec).expansion_set_one.fundamental_dpf_total(samplesPerSec) & "," & upmu_complete_output(sec).expansion_set_one.frequency_l1_e_one_second(samplesPerSec) & "," & upmu_complete_output(sec).expansion_set_one.frequency_l1_e_c37(samplesPerSec) & ","
+                            csv_file_data(csvRowIndex) = csv_file_data(csvRowIndex) & upmu_complete_output(sec).expansion_set_one.fundamental_watts_total(sample) & "," & upmu_complete_output(sec).expansion_set_one.fundamental_var_total(sample) & "," & upmu_complete_output(sec).expansion_set_one.fundamental_va_total(sample) & "," & upmu_complete_output(sec).expansion_set_one.fundamental_dpf_total(sample) & "," & upmu_complete_output(sec).expansion_set_one.frequency_l1_e_one_second(sample) & "," & upmu_complete_output(sec).expansion_set_one.frequency_l1_e_c37(sample) & ","
                         End If
-                        csv_file_data(samplesFolderOneSecond) = csv_file_data(samplesFolderOneSecond) & vbCrLf
+                        csv_file_data(csvRowIndex) = csv_file_data(csvRowIndex) & vbCrLf
                     Next
                 Next
 
