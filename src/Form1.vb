@@ -319,8 +319,6 @@ Public Class Form1
         ' and its run would reuse the shared records and file numbers.
         If btnCancelFileConversion.Enabled Then Exit Sub
         Dim dat_files = My.Computer.FileSystem.GetFiles(txtDatFolder.Text, FileIO.SearchOption.SearchTopLevelOnly, "*.dat")
-        Dim csv_file_name As String = ""
-        Dim csv_file_header As String = ""
 
         If chkWriteCSVFilesToSameFolder.Checked Then txtOutputFolder.Text = txtDatFolder.Text
 
